@@ -301,15 +301,39 @@ Public Class Form1
     End Sub
 
     Private Sub Button_IcOn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_IcOn.Click
+        Dim ret As Integer
+
+        ret = BxlPrint.IcOn()
+        If (ret <> 0) Then
+            MessageBox.Show("Error IcOn")
+        End If
     End Sub
 
     Private Sub Button_IcGetStatus_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_IcGetStatus.Click
+        Dim ret As Integer
+
+        ret = BxlPrint.IcGetStatus()
+        MessageBox.Show("IC Status : " + ret.ToString())
     End Sub
 
     Private Sub Button_IcApdu_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_IcApdu.Click
+        Dim ret As Integer
+        ' GET CHALLENGE: asks the card for 8 random bytes.
+        Dim command() As Byte = {&H0, &H84, &H0, &H0, &H8}
+        Dim response(255) As Byte
+        Dim responseLength As Integer = 0
+
+        ret = BxlPrint.IcApdu(command, command.Length, response, responseLength)
+        If (ret <> 0) Then
+            MessageBox.Show("Error IcApdu")
+            Return
+        End If
+
+        MessageBox.Show(BitConverter.ToString(response, 0, responseLength))
     End Sub
 
     Private Sub Button_IcOff_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_IcOff.Click
+        BxlPrint.IcOff()
     End Sub
 
 End Class
