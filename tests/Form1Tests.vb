@@ -26,9 +26,11 @@ Public Class Form1Tests
         form.Dispose()
     End Sub
 
-    Private Function DeviceButtons() As Button()
-        Return {form.BtnSampleprint, form.BtnBmpPrint, form.BtnBarcode, form.Button1, form.BtnStatus, form.BtnProperty,
-                form.Button4, form.BtnMSRStart, form.BtnMSRcancel, form.Button2, form.Button3, form.Button5}
+    Private Shared ReadOnly Tracks() As String = {"%B4000123412341234^TEST/CARD^2912?", ";4000123412341234=2912?", ";0123456789?"}
+
+    Private Shared Function DeviceButtons(ByVal shown As Form1) As Button()
+        Return {shown.BtnSampleprint, shown.BtnBmpPrint, shown.BtnBarcode, shown.Button1, shown.BtnStatus, shown.BtnProperty,
+                shown.Button4, shown.BtnMSRStart, shown.BtnMSRcancel, shown.Button2, shown.Button3, shown.Button5}
     End Function
 
     ' Runs the action while a timer closes each message box it shows, and returns their texts.
@@ -59,13 +61,14 @@ Public Class Form1Tests
     ' Lays a card for the reader's next swipe in the file that BXL_MSR names.
     Private Shared Function Swipe() As String
         Dim card As String = Path.Combine(Path.GetTempPath(), "bxl-msr-" & Guid.NewGuid().ToString() & ".txt")
-        File.WriteAllLines(card, {"%B4000123412341234^TEST/CARD^2912?", ";4000123412341234=2912?", ";0123456789?"})
+        File.WriteAllLines(card, Tracks)
         Environment.SetEnvironmentVariable("BXL_MSR", card)
         Return card
     End Function
 
-    Private Shared Sub AssertTrack(ByVal expected As String, ByVal label As Label)
-        Assert.Equal(expected, label.Text.TrimEnd(ChrW(0)))
+    ' The labels show every byte that the form decodes, the unfilled ones as NUL characters.
+    Private Sub AssertTracks(ByVal ParamArray expected() As String)
+        Assert.Equal(expected, {form.LblTrack1, form.LblTrack2, form.LblTrack3}.Select(Function(l) l.Text.TrimEnd(ChrW(0))))
     End Sub
 
     <Fact>
@@ -77,8 +80,7 @@ Public Class Form1Tests
             Sub()
                 shown = Application.OpenForms.OfType(Of Form1)().FirstOrDefault(Function(f) f IsNot form)
                 If shown Is Nothing Then Return
-                anyEnabled = {shown.BtnSampleprint, shown.BtnBmpPrint, shown.BtnBarcode, shown.Button1, shown.BtnStatus, shown.BtnProperty,
-                              shown.Button4, shown.BtnMSRStart, shown.BtnMSRcancel, shown.Button2, shown.Button3, shown.Button5}.Any(Function(b) b.Enabled)
+                anyEnabled = DeviceButtons(shown).Any(Function(b) b.Enabled)
                 closer.Stop()
                 shown.Close()
             End Sub
@@ -93,11 +95,11 @@ Public Class Form1Tests
     Public Sub OpenportEnablesTheDeviceButtonsOnlyForAValidPort()
         form.txtPort.Text = ""
         Assert.Equal({"Open Error!"}, Click(form.BtnOpenPort))
-        Assert.All(DeviceButtons(), Sub(b) Assert.False(b.Enabled))
+        Assert.All(DeviceButtons(form), Sub(b) Assert.False(b.Enabled))
 
         form.txtPort.Text = "COM6:19200"
         Open()
-        Assert.All(DeviceButtons(), Sub(b) Assert.True(b.Enabled))
+        Assert.All(DeviceButtons(form), Sub(b) Assert.True(b.Enabled))
     End Sub
 
     <Fact>
@@ -213,9 +215,7 @@ Public Class Form1Tests
             Application.DoEvents()
         Loop
         Assert.False(form.Timer1.Enabled)
-        AssertTrack("%B4000123412341234^TEST/CARD^2912?", form.LblTrack1)
-        AssertTrack(";4000123412341234=2912?", form.LblTrack2)
-        AssertTrack(";0123456789?", form.LblTrack3)
+        AssertTracks(Tracks)
         Assert.False(File.Exists(card))
     End Sub
 
@@ -225,13 +225,10 @@ Public Class Form1Tests
         Click(form.BtnMSRStart)
         Swipe()
         Click(form.Button3)
-        AssertTrack("%B4000123412341234^TEST/CARD^2912?", form.LblTrack1)
-        AssertTrack(";4000123412341234=2912?", form.LblTrack2)
-        AssertTrack(";0123456789?", form.LblTrack3)
+        AssertTracks(Tracks)
 
         Click(form.Button5)
-        Assert.Equal("Use MsrReadFullTrack", form.LblTrack1.Text)
-        AssertTrack("%B4000123412341234^TEST/CARD^2912? ;4000123412341234=2912? ;0123456789?", form.LblTrack2)
+        AssertTracks("Use MsrReadFullTrack", String.Join(" ", Tracks), Tracks(2))
     End Sub
 
     <Fact>
