@@ -31,6 +31,7 @@ Public Class Form1
     End Sub
 
     Private Sub BtnClosePort_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnClosePort.Click
+        Timer1.Enabled = False
         BxlPrint.PrinterClose()
     End Sub
 
@@ -46,11 +47,11 @@ Public Class Form1
         'This call is required by the Windows Form Designer.
         InitializeComponent()
 
-        ' When the library check fails, a message is shown and Close is called, and the rest of
-        ' the constructor still runs.
+        ' When the library check fails, a message is shown and the form closes as soon as it
+        ' loads, and the rest of the constructor still runs.
         If BxlPrint.IsValidLib("bxl.dll") <> True Then
             MessageBox.Show("Unknown architecture!")
-            Close()
+            AddHandler Me.Load, Sub() Me.Close()
         End If
 
         ' These twelve controls are enabled only when PrinterOpen returns 0 in BtnOpenPort_Click.
