@@ -178,7 +178,6 @@ Public Class Form1
     End Sub
 
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
-        Dim FunCode() As Byte
         Dim bufAddr1 As UInteger = 1
         Dim bufSize As UInteger = 3
         Dim ret As Integer
@@ -187,8 +186,7 @@ Public Class Form1
         Dim OutBuf() As Byte = {&H0, &H0, &H0}
 
         ' Call DirectIO
-        FunCode = InBuf
-        ret = BxlPrint.DirectIO(FunCode, bufSize, OutBuf, bufAddr1)
+        ret = BxlPrint.DirectIO(InBuf, bufSize, OutBuf, bufAddr1)
 
         ' Check Functions Return Value
         If ((ret = 0) AndAlso (OutBuf(0) = &H12)) Then
