@@ -93,7 +93,7 @@ Public Class Form1
         ' from index 0 to 11.
         Dim nCount As Integer = oenc.GetByteCount(strBarData.ToCharArray, 0, 12)
         Dim BarData(nCount - 1) As Byte
-        Dim nDummy As Integer = oenc.GetBytes(strBarData, 0, 12, BarData, 0)
+        oenc.GetBytes(strBarData, 0, 12, BarData, 0)
         BxlPrint.PrintBarcode(BarData, 101, 50, 2, 0, 1)
     End Sub
 
